@@ -3,7 +3,7 @@ Public Class WebHookTests
 
     Private Shared Function Send(ByVal id As String, ByVal method As String, Optional ByVal user As String = Nothing) As HttpResponseMessage
         Dim request As New HttpRequestMessage(HttpMethod.Post, "webhook?id=" & id) With {.Content = New StringContent("{""a"":1}")}
-        request.Headers.Add("HttpMethod", method)
+        If method IsNot Nothing Then request.Headers.Add("HttpMethod", method)
         If user IsNot Nothing Then request.Headers.Authorization = New Headers.AuthenticationHeaderValue("Basic", Convert.ToBase64String(Encoding.UTF8.GetBytes(user & ":any")))
         Return client.Send(request)
     End Function
@@ -26,6 +26,7 @@ Public Class WebHookTests
         Assert.Equal(HttpStatusCode.OK, Send("any", "DELETE").StatusCode)
         Assert.Equal(HttpStatusCode.OK, Send("lower", "POST").StatusCode)
         Assert.Equal(HttpStatusCode.Unauthorized, Send("echo", "GET").StatusCode)
+        Assert.Equal(HttpStatusCode.Unauthorized, Send("echo", Nothing).StatusCode)
     End Sub
 
     <Fact>
