@@ -24,7 +24,7 @@ Public Class WebHooks
             ' Option Compare Text makes the wildcard test case-insensitive. Otherwise the stored
             ' method only has to appear somewhere in the request header value, so "post" matches a
             ' header containing "POST".
-            If _returnTable.Rows(0)(gc.conWebHookData.HttpMethod).ToString() = gc.conWebHookData.AnyMethod OrElse If(HttpContext.Current.Request.Headers(gc.conWebHookData.HttpMethod), "").ToString().ToLower().Contains(_returnTable.Rows(0)(gc.conWebHookData.HttpMethod).ToString().ToLower()) Then
+            If _returnTable.Rows(0)(gc.conWebHookData.HttpMethod).ToString() = gc.conWebHookData.AnyMethod OrElse If(HttpContext.Current.Request.Headers(gc.conWebHookData.HttpMethod), "").ToLower().Contains(_returnTable.Rows(0)(gc.conWebHookData.HttpMethod).ToString().ToLower()) Then
                 Dim _theCore As New Processing.ProcessManager(_returnTable.Rows(0)(gc.conWebHookData.CoreCallName).ToString(), getConfToken(RequiresAuthorization))
                 ' VB sizes arrays by upper bound, so (1) gives two slots.
                 Dim params As KeyValuePairs() = New KeyValuePairs(1) {}
